@@ -467,12 +467,11 @@ Public Class Form1
         spread.TypePictCenter = True
         spread.TypePictStretch = True
         spread.TypePictMaintainScale = True
-        ' The image is loaded from a folder six levels above the startup folder. If the file is
-        ' missing, Image.FromFile throws and the rest of this method and of Form1_Load does not
-        ' run.
+        ' The image is loaded from the files folder beside the program. If the file is missing,
+        ' Image.FromFile throws and the rest of this method and of Form1_Load does not run.
         spread.TypePictPicture = _
-            System.Drawing.Image.FromFile(System.Windows.Forms. _
-            Application.StartupPath + "\..\..\..\..\..\..\files\cover.jpg")
+            System.Drawing.Image.FromFile(System.IO.Path.Combine( _
+            AppDomain.CurrentDomain.BaseDirectory, "files", "cover.jpg"))
         spread.set_RowHeight(4, 45)
 
         spread.Row = 5

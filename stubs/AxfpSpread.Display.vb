@@ -1,0 +1,282 @@
+' Stand-in for the grid control: its display. It paints the headers, the cells of the sheet on
+' screen and a strip of sheet tabs, and scrolls the rows.
+Namespace AxFPSpreadADO
+
+    Partial Public Class AxfpSpread
+
+        Private Const TabHeight As Integer = 20
+        Private Const TabWidth As Integer = 64
+        Private ReadOnly vBar As New VScrollBar
+        Friend shown As Integer = 1
+        Private twipsX, twipsY, charW As Single
+
+        Private Sub InitDisplay()
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
+            twipsX = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX()
+            twipsY = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelY()
+            vBar.Visible = False
+            AddHandler vBar.ValueChanged, Sub() If vBar.Value <> sheets(shown).TopRow Then ScrollTo(vBar.Value)
+            Controls.Add(vBar)
+        End Sub
+
+        Private Sub Changed(s As SheetData)
+            If s Is sheets(shown) Then Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            charW = 0
+            MyBase.OnFontChanged(e)
+        End Sub
+
+        ' One column-width unit is the width of a digit.
+        Private ReadOnly Property CharWidth As Single
+            Get
+                If charW = 0 Then charW = Measure("0000000000", 0).Width / 10
+                Return charW
+            End Get
+        End Property
+
+        Private Function Measure(text As String, width As Integer) As SizeF
+            Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
+                Return g.MeasureString(text, Font, If(width > 0, width, Integer.MaxValue))
+            End Using
+        End Function
+
+        Friend Function ColPx(s As SheetData, col As Integer) As Integer
+            Dim width As Double
+            If Not s.ColWidths.TryGetValue(col, width) Then width = If(col = 0, 6, 9)
+            Return CInt(width * CharWidth)
+        End Function
+
+        Friend Function RowPx(s As SheetData, row As Integer) As Integer
+            Dim height As Double
+            If Not s.RowHeights.TryGetValue(Norm(row), height) Then height = 12.75
+            Return CInt(height * 20 / twipsY)
+        End Function
+
+        Private Function RowCount(s As SheetData) As Integer
+            Return If(s.VirtualMode AndAlso s.VirtualMaxRows >= 0, s.VirtualMaxRows, s.MaxRows)
+        End Function
+
+        Private Function HeaderHeight(s As SheetData) As Integer
+            Dim height As Integer = 0
+            For h As Integer = 0 To s.ColHeaderRows - 1
+                height += RowPx(s, -1000 + h)
+            Next
+            Return height
+        End Function
+
+        Private ReadOnly Property DataBottom As Integer
+            Get
+                Return ClientSize.Height - TabHeight
+            End Get
+        End Property
+
+        Private ReadOnly Property DataRight As Integer
+            Get
+                Return ClientSize.Width - If(vBar.Visible, vBar.Width, 0)
+            End Get
+        End Property
+
+        Private Function ColX(s As SheetData, col As Integer) As Integer
+            Dim x As Integer = 0
+            For c As Integer = 0 To col - 1
+                x += ColPx(s, c)
+            Next
+            Return x
+        End Function
+
+        ' Header rows stay at the top; data rows move with TopRow.
+        Private Function RowY(s As SheetData, row As Integer) As Integer
+            Dim y As Integer = 0
+            If row < 1 Then
+                For r As Integer = -1000 To row - 1
+                    y += RowPx(s, r)
+                Next
+                Return y
+            End If
+            y = HeaderHeight(s)
+            For r As Integer = s.TopRow To row - 1
+                y += RowPx(s, r)
+            Next
+            For r As Integer = row To s.TopRow - 1
+                y -= RowPx(s, r)
+            Next
+            Return y
+        End Function
+
+        ''' <summary>
+        ''' The pixels of a block given in cells: X col, Y row, Width columns, Height rows.
+        ''' </summary>
+        Friend Function BlockRect(s As SheetData, block As Rectangle) As Rectangle
+            Dim x As Integer = ColX(s, block.X), y As Integer = RowY(s, block.Y)
+            Dim lastCol As Integer = block.Right - 1, lastRow As Integer = block.Bottom - 1
+            Return Rectangle.FromLTRB(x, y, ColX(s, lastCol) + ColPx(s, lastCol), RowY(s, lastRow) + RowPx(s, lastRow))
+        End Function
+
+        ''' <summary>
+        ''' The block of cells that paints as one with this cell.
+        ''' </summary>
+        Friend Function BlockAt(s As SheetData, row As Integer, col As Integer) As Rectangle
+            Return New Rectangle(col, Norm(row), 1, 1)
+        End Function
+
+        Private Function LastVisibleRow(s As SheetData) As Integer
+            Dim y As Integer = HeaderHeight(s), r As Integer = s.TopRow - 1
+            Do While r < RowCount(s) AndAlso y < DataBottom
+                r += 1
+                y += RowPx(s, r)
+            Loop
+            Return r
+        End Function
+
+        ' The top row that shows the last rows.
+        Private Function MaxTop(s As SheetData) As Integer
+            Dim room As Integer = DataBottom - HeaderHeight(s), r As Integer = RowCount(s)
+            Do While r >= 1 AndAlso RowPx(s, r) <= room
+                room -= RowPx(s, r)
+                r -= 1
+            Loop
+            Return Math.Max(1, r + 1)
+        End Function
+
+        Private Sub UpdateScroll()
+            Dim s As SheetData = sheets(shown), top As Integer = MaxTop(s)
+            s.TopRow = Math.Max(1, Math.Min(s.TopRow, top))
+            vBar.SetBounds(ClientSize.Width - vBar.Width, 0, vBar.Width, DataBottom)
+            If top > 1 AndAlso (s.ScrollBars And 2) <> 0 Then
+                Dim page As Integer = Math.Max(1, RowCount(s) - top + 1)
+                vBar.Minimum = 1
+                vBar.LargeChange = page
+                vBar.Maximum = top + page - 1
+                vBar.Value = s.TopRow
+                vBar.Visible = True
+            Else
+                vBar.Visible = False
+            End If
+        End Sub
+
+        Private Sub ScrollTo(top As Integer)
+            Dim s As SheetData = sheets(shown)
+            s.TopRow = Math.Max(1, Math.Min(top, MaxTop(s)))
+            UpdateScroll()
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            If vBar.Visible Then ScrollTo(sheets(shown).TopRow - Math.Sign(e.Delta) * 3)
+            MyBase.OnMouseWheel(e)
+        End Sub
+
+        Protected Overrides Sub OnResize(e As EventArgs)
+            UpdateScroll()
+            MyBase.OnResize(e)
+        End Sub
+
+        Friend Function TabRect(sheet As Integer) As Rectangle
+            Return New Rectangle(2 + (sheet - 1) * TabWidth, DataBottom, TabWidth - 2, TabHeight - 2)
+        End Function
+
+        ''' <summary>
+        ''' Shows another sheet, after telling Form1 through SheetChanging.
+        ''' </summary>
+        Private Sub ShowSheet(sheet As Integer)
+            If sheet = shown Then Return
+            RaiseEvent SheetChanging(Me, New _DSpreadEvents_SheetChangingEvent With {.newSheet = sheet})
+            shown = sheet
+            UpdateScroll()
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            For i As Integer = 1 To 5
+                If TabRect(i).Contains(e.Location) Then
+                    ShowSheet(i)
+                    Return
+                End If
+            Next
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim s As SheetData = sheets(shown), g As Graphics = e.Graphics, top As Integer = HeaderHeight(s)
+            UpdateScroll()
+            g.Clear(SystemColors.Window)
+            g.SetClip(New Rectangle(0, top, DataRight, DataBottom - top))
+            PaintRows(g, s, s.TopRow, LastVisibleRow(s))
+            g.SetClip(New Rectangle(0, 0, DataRight, top))
+            PaintRows(g, s, -1000, -1000 + s.ColHeaderRows - 1)
+            g.ResetClip()
+            g.FillRectangle(SystemBrushes.Control, 0, DataBottom, ClientSize.Width, TabHeight)
+            For i As Integer = 1 To 5
+                Dim tab As Rectangle = TabRect(i)
+                g.FillRectangle(If(i = shown, SystemBrushes.Window, SystemBrushes.Control), tab)
+                g.DrawRectangle(SystemPens.ControlDark, tab)
+                TextRenderer.DrawText(g, "Sheet" & i, Font, tab, SystemColors.ControlText)
+            Next
+            MyBase.OnPaint(e)
+        End Sub
+
+        Private Sub PaintRows(g As Graphics, s As SheetData, firstRow As Integer, lastRow As Integer)
+            Dim done As New HashSet(Of Rectangle)
+            For r As Integer = firstRow To lastRow
+                Dim c As Integer = 0
+                Do While c <= s.MaxCols AndAlso ColX(s, c) < DataRight
+                    Dim block As Rectangle = BlockAt(s, r, c)
+                    If done.Add(block) Then PaintCell(g, s, block.Y, block.X, BlockRect(s, block))
+                    c += 1
+                Loop
+            Next
+        End Sub
+
+        Private Sub PaintCell(g As Graphics, s As SheetData, row As Integer, col As Integer, rect As Rectangle)
+            If row < 1 OrElse col = 0 Then
+                g.FillRectangle(SystemBrushes.Control, rect)
+                g.DrawLine(SystemPens.ControlDark, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
+                g.DrawLine(SystemPens.ControlDark, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
+                TextRenderer.DrawText(g, HeaderText(s, row, col), Font, rect, SystemColors.ControlText, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine)
+                Return
+            End If
+            g.DrawLine(Pens.LightGray, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
+            g.DrawLine(Pens.LightGray, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
+            rect.Inflate(-2, -1)
+            Using format As StringFormat = TextFormat(s, row, col)
+                g.DrawString(DisplayText(s, row, col), Font, Brushes.Black, rect, format)
+            End Using
+        End Sub
+
+        Private Function TextFormat(s As SheetData, row As Integer, col As Integer) As StringFormat
+            Dim format As New StringFormat
+            format.Alignment = AlignOf(GetP(s, row, col, "TypeHAlign", 0))
+            format.LineAlignment = AlignOf(GetP(s, row, col, "TypeVAlign", 0))
+            If Not GetP(s, row, col, "TypeTextWordWrap", False) Then format.FormatFlags = StringFormatFlags.NoWrap
+            Return format
+        End Function
+
+        ' 0 near, 1 far, 2 centre.
+        Private Shared Function AlignOf(align As Integer) As StringAlignment
+            Return If(align = 2, StringAlignment.Center, If(align = 1, StringAlignment.Far, StringAlignment.Near))
+        End Function
+
+        ''' <summary>
+        ''' A header's own text, else the column's letter in the bottom header row and the row's
+        ''' number in the row headers.
+        ''' </summary>
+        Private Function HeaderText(s As SheetData, row As Integer, col As Integer) As String
+            Dim found As Dictionary(Of String, Object) = Nothing
+            If s.Cells.TryGetValue((Norm(row), col), found) AndAlso found.ContainsKey("Text") Then Return CStr(found("Text"))
+            If col = 0 AndAlso row >= 1 Then Return CStr(row)
+            If col >= 1 AndAlso Norm(row) = -1000 + s.ColHeaderRows - 1 Then Return ColNumberToLetter(col)
+            Return ""
+        End Function
+
+        ''' <summary>
+        ''' What a cell shows.
+        ''' </summary>
+        Friend Function DisplayText(s As SheetData, row As Integer, col As Integer) As String
+            Return CellText(s, row, col)
+        End Function
+
+    End Class
+
+End Namespace
