@@ -115,10 +115,47 @@ Namespace AxFPSpreadADO
         End Function
 
         ''' <summary>
-        ''' The block of cells that paints as one with this cell.
+        ''' The block of cells that paints as one with this cell: its span, else the run of equal
+        ''' text along a merging row, else down a merging column.
         ''' </summary>
         Friend Function BlockAt(s As SheetData, row As Integer, col As Integer) As Rectangle
-            Return New Rectangle(col, Norm(row), 1, 1)
+            row = Norm(row)
+            For Each span As Rectangle In s.Spans
+                If span.Contains(col, row) Then Return span
+            Next
+            If row >= 1 AndAlso col >= 1 Then
+                Dim run As Rectangle = RowRun(s, row, col)
+                If run.Width > 1 OrElse GetP(s, -1, col, "Merge", 0) = 0 Then Return run
+                Dim first As Integer = row, last As Integer = row
+                Do While first > 1 AndAlso Joins(s, first - 1, col, row) AndAlso RowRun(s, first - 1, col).Width = 1
+                    first -= 1
+                Loop
+                Do While last < s.MaxRows AndAlso Joins(s, last + 1, col, row) AndAlso RowRun(s, last + 1, col).Width = 1
+                    last += 1
+                Loop
+                Return New Rectangle(col, first, 1, last - first + 1)
+            End If
+            Return New Rectangle(col, row, 1, 1)
+        End Function
+
+        Private Function RowRun(s As SheetData, row As Integer, col As Integer) As Rectangle
+            Dim first As Integer = col, last As Integer = col
+            If GetP(s, row, -1, "Merge", 0) <> 0 Then
+                Do While first > 1 AndAlso Joins(s, row, first - 1, row, col)
+                    first -= 1
+                Loop
+                Do While last < s.MaxCols AndAlso Joins(s, row, last + 1, row, col)
+                    last += 1
+                Loop
+            End If
+            Return New Rectangle(first, row, last - first + 1, 1)
+        End Function
+
+        ' Whether a cell outside every span shows the same, non-empty text as another.
+        Private Function Joins(s As SheetData, row As Integer, col As Integer, otherRow As Integer, Optional otherCol As Integer = -1) As Boolean
+            If otherCol = -1 Then otherCol = col
+            Dim text As String = CellText(s, row, col)
+            Return text <> "" AndAlso text = CellText(s, otherRow, otherCol) AndAlso Not s.Spans.Exists(Function(span) span.Contains(col, row))
         End Function
 
         Private Function LastVisibleRow(s As SheetData) As Integer

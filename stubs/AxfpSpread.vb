@@ -9,7 +9,7 @@ Namespace AxFPSpreadADO
         Implements System.ComponentModel.ISupportInitialize
 
         ' Form1 addresses sheets 1 to 5.
-        Private ReadOnly sheets(5) As SheetData
+        Friend ReadOnly sheets(5) As SheetData
         Private _sheet As Integer = 1
 
         Public Event SheetChanging As EventHandler(Of _DSpreadEvents_SheetChangingEvent)
