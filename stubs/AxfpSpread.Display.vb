@@ -17,6 +17,7 @@ Namespace AxFPSpreadADO
             vBar.Visible = False
             AddHandler vBar.ValueChanged, Sub() If vBar.Value <> sheets(shown).TopRow Then ScrollTo(vBar.Value)
             Controls.Add(vBar)
+            InitEditing()
         End Sub
 
         Private Sub Changed(s As SheetData)
@@ -219,20 +220,11 @@ Namespace AxFPSpreadADO
         ''' </summary>
         Private Sub ShowSheet(sheet As Integer)
             If sheet = shown Then Return
+            EndEdit(True)
             RaiseEvent SheetChanging(Me, New _DSpreadEvents_SheetChangingEvent With {.newSheet = sheet})
             shown = sheet
             UpdateScroll()
             Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-            MyBase.OnMouseDown(e)
-            For i As Integer = 1 To 5
-                If TabRect(i).Contains(e.Location) Then
-                    ShowSheet(i)
-                    Return
-                End If
-            Next
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -276,10 +268,71 @@ Namespace AxFPSpreadADO
             End If
             g.DrawLine(Pens.LightGray, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
             g.DrawLine(Pens.LightGray, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
-            rect.Inflate(-2, -1)
+            rect.Inflate(-1, -1)
+            Dim text As String = DisplayText(s, row, col)
+            Select Case CInt(GetP(s, row, col, "CellType", 0))
+                Case CellTypeConstants.CellTypeButton
+                    ControlPaint.DrawButton(g, rect, If(pressed = New Point(col, row), ButtonState.Pushed, ButtonState.Normal))
+                    TextRenderer.DrawText(g, GetP(s, row, col, "TypeButtonText", ""), Font, rect, ForeColor)
+                    Return
+                Case CellTypeConstants.CellTypeComboBox
+                    ControlPaint.DrawComboButton(g, rect.Right - 16, rect.Top, 16, Math.Min(rect.Height, 20), ButtonState.Normal)
+                    rect.Width -= 16
+                Case CellTypeConstants.CellTypeCheckBox
+                    ControlPaint.DrawCheckBox(g, rect.X + 2, rect.Y + (rect.Height - 13) \ 2, 13, 13, If(text = "1", ButtonState.Checked, ButtonState.Normal))
+                    rect = Rectangle.FromLTRB(rect.X + 18, rect.Y, rect.Right, rect.Bottom)
+                    text = GetP(s, row, col, "TypeCheckText", "")
+                Case CellTypeConstants.CellTypePicture
+                    PaintPicture(g, s, row, col, rect)
+                    Return
+                Case CellTypeConstants.CellTypeOwnerDrawn
+                    Dim hdc As IntPtr = g.GetHdc()
+                    Try
+                        RaiseEvent DrawItem(Me, New _DSpreadEvents_DrawItemEvent With {.hDC = hdc.ToInt64(), .col = col, .row = row,
+                            .style = GetP(s, row, col, "TypeOwnerDrawStyle", 0), .left = CInt(rect.Left * twipsX), .top = CInt(rect.Top * twipsY),
+                            .right = CInt(rect.Right * twipsX), .bottom = CInt(rect.Bottom * twipsY)})
+                    Finally
+                        g.ReleaseHdc(hdc)
+                    End Try
+                    Return
+                Case CellTypeConstants.CellTypeStaticText
+                    If GetP(s, row, col, "TypeTextShadow", False) Then
+                        g.FillRectangle(SystemBrushes.Control, rect)
+                        ControlPaint.DrawBorder3D(g, rect, Border3DStyle.RaisedInner)
+                    End If
+            End Select
+            rect.Inflate(-1, 0)
             Using format As StringFormat = TextFormat(s, row, col)
-                g.DrawString(DisplayText(s, row, col), Font, Brushes.Black, rect, format)
+                ' TypeTextPrefix: "&" underlines the letter after it.
+                Dim amp As Integer = If(GetP(s, row, col, "TypeTextPrefix", False), text.IndexOf("&"c), -1)
+                If amp >= 0 AndAlso amp < text.Length - 1 Then
+                    text = text.Remove(amp, 1)
+                    format.SetMeasurableCharacterRanges({New CharacterRange(amp, 1)})
+                    Dim letter As RectangleF = g.MeasureCharacterRanges(text, Font, rect, format)(0).GetBounds(g)
+                    g.DrawLine(Pens.Black, letter.Left + 1, letter.Bottom - 2, letter.Right - 1, letter.Bottom - 2)
+                End If
+                g.DrawString(text, Font, Brushes.Black, rect, format)
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' TypePictStretch fills the cell, keeping the picture's shape with TypePictMaintainScale;
+        ''' TypePictCenter centres it.
+        ''' </summary>
+        Private Sub PaintPicture(g As Graphics, s As SheetData, row As Integer, col As Integer, rect As Rectangle)
+            Dim picture As Image = GetP(s, row, col, "TypePictPicture", Nothing)
+            If picture Is Nothing Then Return
+            Dim size As SizeF = picture.Size
+            If GetP(s, row, col, "TypePictStretch", False) Then
+                size = rect.Size
+                If GetP(s, row, col, "TypePictMaintainScale", False) Then
+                    Dim scale As Single = Math.Min(rect.Width / picture.Width, rect.Height / picture.Height)
+                    size = New SizeF(picture.Width * scale, picture.Height * scale)
+                End If
+            End If
+            Dim at As PointF = rect.Location
+            If GetP(s, row, col, "TypePictCenter", False) Then at = New PointF(rect.X + (rect.Width - size.Width) / 2, rect.Y + (rect.Height - size.Height) / 2)
+            g.DrawImage(picture, New RectangleF(at, size))
         End Sub
 
         Private Function TextFormat(s As SheetData, row As Integer, col As Integer) As StringFormat
@@ -311,7 +364,48 @@ Namespace AxFPSpreadADO
         ''' What a cell shows.
         ''' </summary>
         Friend Function DisplayText(s As SheetData, row As Integer, col As Integer) As String
-            Return CellText(s, row, col)
+            Dim text As String = CellText(s, row, col)
+            If row < 1 OrElse col = 0 OrElse text = "" Then Return text
+            Dim invariant As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
+            Dim number As Double, moment As Date
+            Dim isNumber As Boolean = Double.TryParse(text, Globalization.NumberStyles.Any, invariant, number)
+            Dim isDate As Boolean = Date.TryParse(text, invariant, Globalization.DateTimeStyles.None, moment)
+            Select Case CInt(GetP(s, row, col, "CellType", 0))
+                Case CellTypeConstants.CellTypeDate
+                    If isDate Then Return moment.ToString(If(GetP(s, row, col, "TypeDateCentury", False), "MM/dd/yyyy", "MM/dd/yy"), invariant)
+                Case CellTypeConstants.CellTypeTime
+                    Dim separator As Integer = GetP(s, row, col, "TypeTimeSeparator", 0)
+                    Dim sep As String = "'" & If(separator = 0, ":", ChrW(separator)) & "'"
+                    Dim twelve As Boolean = GetP(s, row, col, "TypeTime24Hour", 0) = 0
+                    Dim pattern As String = If(twelve, "hh", "HH") & sep & "mm" & If(GetP(s, row, col, "TypeTimeSeconds", False), sep & "ss", "") & If(twelve, " tt", "")
+                    If isDate Then Return moment.ToString(pattern, invariant)
+                Case CellTypeConstants.CellTypeCurrency
+                    If isNumber Then Return number.ToString("C2")
+                Case CellTypeConstants.CellTypeNumber
+                    If isNumber Then Return number.ToString("F" & GetP(s, row, col, "TypeNumberDecPlaces", 2), invariant)
+                Case CellTypeConstants.CellTypePercent
+                    If isNumber Then Return number.ToString("F2", invariant) & "%"
+                Case CellTypeConstants.CellTypePic
+                    Return ApplyMask(GetP(s, row, col, "TypePicMask", ""), text)
+            End Select
+            Return text
+        End Function
+
+        ' Each 9 in the mask takes the next digit of the text; the mask's other characters stay.
+        Private Shared Function ApplyMask(mask As String, text As String) As String
+            If mask = "" Then Return text
+            Dim digits As New Queue(Of Char)(text.Where(AddressOf Char.IsDigit))
+            Dim masked As New System.Text.StringBuilder
+            For Each c As Char In mask
+                If c <> "9"c Then
+                    masked.Append(c)
+                ElseIf digits.Count > 0 Then
+                    masked.Append(digits.Dequeue())
+                Else
+                    masked.Append("_"c)
+                End If
+            Next
+            Return masked.ToString()
         End Function
 
     End Class

@@ -23,6 +23,19 @@ Friend Module Ui
         Application.DoEvents()
     End Sub
 
+    ' Clicks a cell of the sheet on screen.
+    Sub ClickCell(form As OverView.Form1, row As Integer, col As Integer)
+        Dim spread As AxFPSpreadADO.AxfpSpread = form.spread
+        Dim rect As Rectangle = spread.BlockRect(spread.sheets(spread.shown), spread.BlockAt(spread.sheets(spread.shown), row, col))
+        Click(spread, New Point(rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2))
+    End Sub
+
+    Function Paint(form As OverView.Form1) As Bitmap
+        Dim shot As New Bitmap(form.spread.Width, form.spread.Height)
+        form.spread.DrawToBitmap(shot, New Rectangle(Point.Empty, shot.Size))
+        Return shot
+    End Function
+
     Function TextAt(form As OverView.Form1, sheet As Integer, row As Integer, col As Integer) As String
         form.spread.Sheet = sheet
         form.spread.Row = row

@@ -1,0 +1,137 @@
+' Stand-in for the grid control: clicks and typing. Text cells open an editor over the cell, a check
+' box toggles, a combo box opens its list and a button presses.
+Namespace AxFPSpreadADO
+
+    Partial Public Class AxfpSpread
+
+        Private ReadOnly editor As New TextBox With {.Visible = False, .BorderStyle = BorderStyle.None}
+        Private ReadOnly list As New ComboBox With {.Visible = False, .DropDownStyle = ComboBoxStyle.DropDownList}
+        ' Cells as X col, Y row; Point.Empty, a header, stands for none.
+        Private editing, listing, pressed As Point
+        Private active As New Point(1, 1)
+
+        Private Sub InitEditing()
+            AddHandler editor.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Escape Then EndEdit(e.KeyCode = Keys.Enter)
+            AddHandler editor.LostFocus, Sub() EndEdit(True)
+            AddHandler list.DropDownClosed, AddressOf CloseList
+            Controls.Add(editor)
+            Controls.Add(list)
+        End Sub
+
+        ''' <summary>
+        ''' The cell under a point: header rows are -1000 and on, the row headers col 0.
+        ''' </summary>
+        Private Function HitCell(at As Point, ByRef row As Integer, ByRef col As Integer) As Boolean
+            Dim s As SheetData = sheets(shown), x As Integer = 0, y As Integer = 0
+            If at.X >= DataRight OrElse at.Y >= DataBottom Then Return False
+            col = -1
+            For c As Integer = 0 To s.MaxCols
+                x += ColPx(s, c)
+                If at.X < x Then
+                    col = c
+                    Exit For
+                End If
+            Next
+            For Each r As Integer In Enumerable.Range(-1000, s.ColHeaderRows).Concat(Enumerable.Range(s.TopRow, Math.Max(0, RowCount(s) - s.TopRow + 1)))
+                y += RowPx(s, r)
+                If at.Y < y Then
+                    row = r
+                    Return col <> -1
+                End If
+            Next
+            Return False
+        End Function
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            For i As Integer = 1 To 5
+                If TabRect(i).Contains(e.Location) Then
+                    ShowSheet(i)
+                    Return
+                End If
+            Next
+            Dim s As SheetData = sheets(shown), row, col As Integer
+            If Not HitCell(e.Location, row, col) Then Return
+            EndEdit(True)
+            If row < 1 OrElse col = 0 Then Return
+            Dim block As Rectangle = BlockAt(s, row, col)
+            row = block.Y
+            col = block.X
+            active = New Point(col, row)
+            Focus()
+            If s.OperationMode = OperationModeConstants.OperationModeReadOnly Then Return
+            Select Case CInt(GetP(s, row, col, "CellType", 0))
+                Case CellTypeConstants.CellTypeCheckBox
+                    Own(s, row, col)("Text") = If(CellText(s, row, col) = "1", "0", "1")
+                    Invalidate()
+                Case CellTypeConstants.CellTypeComboBox
+                    listing = New Point(col, row)
+                    list.Items.Clear()
+                    list.Items.AddRange(CStr(GetP(s, row, col, "TypeComboBoxList", "")).Split(ChrW(9)))
+                    list.SelectedItem = CellText(s, row, col)
+                    list.Bounds = BlockRect(s, block)
+                    list.Visible = True
+                    list.Focus()
+                    list.DroppedDown = True
+                Case CellTypeConstants.CellTypeButton
+                    pressed = New Point(col, row)
+                    Invalidate()
+                Case CellTypeConstants.CellTypeStaticText, CellTypeConstants.CellTypePicture, CellTypeConstants.CellTypeOwnerDrawn
+                Case Else
+                    StartEdit(row, col, Nothing)
+            End Select
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            pressed = Point.Empty
+            Invalidate()
+            MyBase.OnMouseUp(e)
+        End Sub
+
+        ' Typing in a text cell opens its editor with what was typed.
+        Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
+            MyBase.OnKeyPress(e)
+            Dim s As SheetData = sheets(shown)
+            If editing <> Point.Empty OrElse Char.IsControl(e.KeyChar) OrElse s.OperationMode = OperationModeConstants.OperationModeReadOnly Then Return
+            Select Case CInt(GetP(s, active.Y, active.X, "CellType", 0))
+                Case CellTypeConstants.CellTypeEdit, CellTypeConstants.CellTypeNumber, CellTypeConstants.CellTypeCurrency, CellTypeConstants.CellTypePercent,
+                     CellTypeConstants.CellTypePic, CellTypeConstants.CellTypeDate, CellTypeConstants.CellTypeTime
+                    StartEdit(active.Y, active.X, e.KeyChar)
+                    e.Handled = True
+            End Select
+        End Sub
+
+        Private Sub StartEdit(row As Integer, col As Integer, typed As String)
+            Dim s As SheetData = sheets(shown)
+            editing = New Point(col, row)
+            editor.MaxLength = GetP(s, row, col, "TypeEditLen", 60)
+            editor.Text = If(typed, CellText(s, row, col))
+            Dim rect As Rectangle = BlockRect(s, BlockAt(s, row, col))
+            rect.Inflate(-2, -2)
+            editor.Bounds = rect
+            editor.Visible = True
+            editor.Focus()
+            editor.SelectionStart = editor.TextLength
+        End Sub
+
+        ''' <summary>
+        ''' Closes an open editor, storing what was typed when keep is set.
+        ''' </summary>
+        Private Sub EndEdit(keep As Boolean)
+            If editing = Point.Empty Then Return
+            Dim cell As Point = editing
+            editing = Point.Empty
+            If keep Then Own(sheets(shown), cell.Y, cell.X)("Text") = editor.Text
+            editor.Visible = False
+            Invalidate()
+        End Sub
+
+        Private Sub CloseList(sender As Object, e As EventArgs)
+            If list.SelectedItem IsNot Nothing Then Own(sheets(shown), listing.Y, listing.X)("Text") = list.SelectedItem
+            list.Visible = False
+            Invalidate()
+        End Sub
+
+    End Class
+
+End Namespace
