@@ -11,7 +11,7 @@ Namespace AxFPSpreadADO
         Private twipsX, twipsY, charW As Single
 
         Private Sub InitDisplay()
-            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
             twipsX = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelX()
             twipsY = Microsoft.VisualBasic.Compatibility.VB6.TwipsPerPixelY()
             vBar.Visible = False
@@ -227,9 +227,19 @@ Namespace AxFPSpreadADO
             Invalidate()
         End Sub
 
+        ' Paints through a bitmap, so handlers get a bitmap's device context: Mono's visual styles
+        ' can't draw through a window's.
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
-            Dim s As SheetData = sheets(shown), g As Graphics = e.Graphics, top As Integer = HeaderHeight(s)
             UpdateScroll()
+            Using buffer As New Bitmap(Math.Max(1, ClientSize.Width), Math.Max(1, ClientSize.Height)), g As Graphics = Graphics.FromImage(buffer)
+                PaintSheet(g)
+                e.Graphics.DrawImageUnscaled(buffer, 0, 0)
+            End Using
+            MyBase.OnPaint(e)
+        End Sub
+
+        Private Sub PaintSheet(g As Graphics)
+            Dim s As SheetData = sheets(shown), top As Integer = HeaderHeight(s)
             g.Clear(SystemColors.Window)
             g.SetClip(New Rectangle(0, top, DataRight, DataBottom - top))
             PaintRows(g, s, s.TopRow, LastVisibleRow(s))
@@ -243,7 +253,6 @@ Namespace AxFPSpreadADO
                 g.DrawRectangle(SystemPens.ControlDark, tab)
                 TextRenderer.DrawText(g, "Sheet" & i, Font, tab, SystemColors.ControlText)
             Next
-            MyBase.OnPaint(e)
         End Sub
 
         Private Sub PaintRows(g As Graphics, s As SheetData, firstRow As Integer, lastRow As Integer)
@@ -286,15 +295,22 @@ Namespace AxFPSpreadADO
                     PaintPicture(g, s, row, col, rect)
                     Return
                 Case CellTypeConstants.CellTypeOwnerDrawn
-                    Dim hdc As IntPtr = g.GetHdc()
-                    Try
-                        RaiseEvent DrawItem(Me, New _DSpreadEvents_DrawItemEvent With {.hDC = hdc.ToInt64(), .col = col, .row = row,
-                            .style = GetP(s, row, col, "TypeOwnerDrawStyle", 0), .left = CInt(rect.Left * twipsX), .top = CInt(rect.Top * twipsY),
-                            .right = CInt(rect.Right * twipsX), .bottom = CInt(rect.Bottom * twipsY)})
-                    Finally
-                        g.ReleaseHdc(hdc)
-                    End Try
+                    WithHdc(g, Sub(hdc) RaiseEvent DrawItem(Me, New _DSpreadEvents_DrawItemEvent With {.hDC = hdc, .col = col, .row = row,
+                        .style = GetP(s, row, col, "TypeOwnerDrawStyle", 0), .left = CInt(rect.Left * twipsX), .top = CInt(rect.Top * twipsY),
+                        .right = CInt(rect.Right * twipsX), .bottom = CInt(rect.Bottom * twipsY)}))
                     Return
+                Case CellTypeConstants.CellTypeCustom
+                    Dim name As String = GetP(s, row, col, "TypeCustomName", "")
+                    If customTypes.ContainsKey(name) AndAlso customTypes(name)(3) AndAlso renderers.Add(name) Then
+                        RaiseEvent CTCreateRendererControl(Me, New _DSpreadEvents_CTCreateRendererControlEvent)
+                    End If
+                    Dim paint As New _DSpreadEvents_CTPaintCellEvent With {.name = name, .cellLeft = rect.Left, .cellTop = rect.Top,
+                        .cellRight = rect.Right, .cellBottom = rect.Bottom, .value = text, .appearance = New CTAppearance With {.ForeColor = Color.Black.ToArgb()}}
+                    WithHdc(g, Sub(hdc)
+                                   paint.hDC = hdc
+                                   RaiseEvent CTPaintCell(Me, paint)
+                               End Sub)
+                    If paint.handled Then Return
                 Case CellTypeConstants.CellTypeStaticText
                     If GetP(s, row, col, "TypeTextShadow", False) Then
                         g.FillRectangle(SystemBrushes.Control, rect)
@@ -313,6 +329,16 @@ Namespace AxFPSpreadADO
                 End If
                 g.DrawString(text, Font, Brushes.Black, rect, format)
             End Using
+        End Sub
+
+        ' Lends a handler a real device context for the graphics.
+        Private Shared Sub WithHdc(g As Graphics, draw As Action(Of Long))
+            Dim hdc As IntPtr = g.GetHdc()
+            Try
+                draw(hdc.ToInt64())
+            Finally
+                g.ReleaseHdc(hdc)
+            End Try
         End Sub
 
         ''' <summary>

@@ -9,6 +9,9 @@ Namespace AxFPSpreadADO
         ' Cells as X col, Y row; Point.Empty, a header, stands for none.
         Private editing, listing, pressed As Point
         Private active As New Point(1, 1)
+        Private customEditing As Point
+        Private ReadOnly editors As New Dictionary(Of String, Control)
+        Private ReadOnly renderers As New HashSet(Of String)
 
         Private Sub InitEditing()
             AddHandler editor.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Escape Then EndEdit(e.KeyCode = Keys.Enter)
@@ -51,8 +54,7 @@ Namespace AxFPSpreadADO
                 End If
             Next
             Dim s As SheetData = sheets(shown), row, col As Integer
-            If Not HitCell(e.Location, row, col) Then Return
-            EndEdit(True)
+            If Not HitCell(e.Location, row, col) OrElse Not EndEdit(True) Then Return
             If row < 1 OrElse col = 0 Then Return
             Dim block As Rectangle = BlockAt(s, row, col)
             row = block.Y
@@ -76,6 +78,8 @@ Namespace AxFPSpreadADO
                 Case CellTypeConstants.CellTypeButton
                     pressed = New Point(col, row)
                     Invalidate()
+                Case CellTypeConstants.CellTypeCustom
+                    StartCustomEdit(row, col, e)
                 Case CellTypeConstants.CellTypeStaticText, CellTypeConstants.CellTypePicture, CellTypeConstants.CellTypeOwnerDrawn
                 Case Else
                     StartEdit(row, col, Nothing)
@@ -115,21 +119,98 @@ Namespace AxFPSpreadADO
         End Sub
 
         ''' <summary>
-        ''' Closes an open editor, storing what was typed when keep is set.
+        ''' Closes an open editor, storing what was typed when keep is set. False when a custom
+        ''' cell's edit stays open.
         ''' </summary>
-        Private Sub EndEdit(keep As Boolean)
-            If editing = Point.Empty Then Return
+        Private Function EndEdit(keep As Boolean) As Boolean
+            If editing = Point.Empty Then Return EndCustomEdit()
             Dim cell As Point = editing
             editing = Point.Empty
             If keep Then Own(sheets(shown), cell.Y, cell.X)("Text") = editor.Text
             editor.Visible = False
             Invalidate()
-        End Sub
+            Return True
+        End Function
 
         Private Sub CloseList(sender As Object, e As EventArgs)
             If list.SelectedItem IsNot Nothing Then Own(sheets(shown), listing.Y, listing.X)("Text") = list.SelectedItem
             list.Visible = False
             Invalidate()
+        End Sub
+
+        ''' <summary>
+        ''' Opens a custom cell's editor: the control that CTCreateEditorControl gives on the type's
+        ''' first edit, set to the cell's value, sized by CTGetPreferredSize and placed over the cell.
+        ''' </summary>
+        Private Sub StartCustomEdit(row As Integer, col As Integer, click As MouseEventArgs)
+            Dim s As SheetData = sheets(shown), name As String = GetP(s, row, col, "TypeCustomName", "")
+            If Not customTypes.ContainsKey(name) OrElse Not customTypes(name)(0) Then Return
+            If Not editors.ContainsKey(name) Then
+                Dim create As New _DSpreadEvents_CTCreateEditorControlEvent With {.name = name}
+                If customTypes(name)(1) Then RaiseEvent CTCreateEditorControl(Me, create)
+                editors(name) = create.editorControl
+                RaiseEvent CTInitializeControl(Me, New _DSpreadEvents_CTInitializeControlEvent)
+            End If
+            Dim control As Control = editors(name)
+            If control Is Nothing Then Return
+            RaiseEvent CTSetValue(Me, New _DSpreadEvents_CTSetValueEvent With {.name = name, .value = CellText(s, row, col)})
+            Dim rect As Rectangle = BlockRect(s, BlockAt(s, row, col))
+            Dim size As New _DSpreadEvents_CTGetPreferredSizeEvent With {.name = name, .preferredWidth = rect.Width, .preferredHeight = rect.Height}
+            RaiseEvent CTGetPreferredSize(Me, size)
+            Dim at As Point = rect.Location
+            If control.Parent IsNot Nothing AndAlso control.Parent IsNot Me Then at = control.Parent.PointToClient(PointToScreen(at))
+            control.Bounds = New Rectangle(at.X, at.Y, size.preferredWidth, size.preferredHeight)
+            ' The mouse message, with the click's place in the editor packed into lParam.
+            RaiseEvent CTStartEditing(Me, New _DSpreadEvents_CTStartEditingEvent With {.name = name, .msg = If(click.Clicks > 1, &H203, &H201),
+                .lParam = ((click.Y - rect.Y) << 16) Or ((click.X - rect.X) And &HFFFF)})
+            customEditing = New Point(col, row)
+            control.Visible = True
+            control.BringToFront()
+            control.Focus()
+        End Sub
+
+        ''' <summary>
+        ''' Ends a custom cell's edit unless CTStopEditing cancels it; the value that
+        ''' CTGetEditorValue gives goes into the cell.
+        ''' </summary>
+        Private Function EndCustomEdit() As Boolean
+            If customEditing = Point.Empty Then Return True
+            Dim s As SheetData = sheets(shown), name As String = GetP(s, customEditing.Y, customEditing.X, "TypeCustomName", "")
+            Dim stopping As New _DSpreadEvents_CTStopEditingEvent With {.name = name}
+            RaiseEvent CTStopEditing(Me, stopping)
+            If stopping.cancel Then Return False
+            Dim result As New _DSpreadEvents_CTGetEditorValueEvent With {.name = name}
+            RaiseEvent CTGetEditorValue(Me, result)
+            Own(s, customEditing.Y, customEditing.X)("Text") = CStr(result.value)
+            customEditing = Point.Empty
+            editors(name).Visible = False
+            Invalidate()
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Over a custom cell with reserved locations, shows the cursor its handlers choose.
+        ''' </summary>
+        Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            Dim s As SheetData = sheets(shown), row, col As Integer
+            Dim chosen As Cursor = If(_cursorStyle = CursorStyleConstants.CursorStyleArrow, Cursors.Arrow, Cursors.Default)
+            If HitCell(e.Location, row, col) AndAlso row >= 1 AndAlso col >= 1 AndAlso GetP(s, row, col, "CellType", 0) = CellTypeConstants.CellTypeCustom Then
+                Dim name As String = GetP(s, row, col, "TypeCustomName", "")
+                If customTypes.ContainsKey(name) AndAlso customTypes(name)(2) Then
+                    Dim rect As Rectangle = BlockRect(s, BlockAt(s, row, col))
+                    Dim where As New _DSpreadEvents_CTIsReservedLocationEvent With {.name = name, .cellLeft = rect.Left, .cellTop = rect.Top,
+                        .cellRight = rect.Right, .cellBottom = rect.Bottom, .x = e.X, .y = e.Y}
+                    RaiseEvent CTIsReservedLocation(Me, where)
+                    If where.reservedCursorId <> 0 Then
+                        Dim pick As New _DSpreadEvents_CTGetReservedCursorEvent With {.reservedCursorId = where.reservedCursorId}
+                        RaiseEvent CTGetReservedCursor(Me, pick)
+                        ' The user32 stand-in hands back a standard cursor's id as its handle.
+                        chosen = If(pick.reservedCursor = 32515, Cursors.Cross, If(pick.reservedCursor = 32512, Cursors.Arrow, chosen))
+                    End If
+                End If
+            End If
+            Cursor = chosen
         End Sub
 
     End Class

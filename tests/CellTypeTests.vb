@@ -4,8 +4,7 @@ Public Class CellTypeTests
     Public Sub OwnerDrawnCellGetsFormsRedEllipse()
         Using form As OverView.Form1 = Open()
             ShowSheet(form, 2)
-            Dim spread As AxFPSpreadADO.AxfpSpread = form.spread
-            Dim cell As Rectangle = spread.BlockRect(spread.sheets(2), spread.BlockAt(spread.sheets(2), 6, 4))
+            Dim cell As Rectangle = CellRect(form, 6, 4)
             Using shot As Bitmap = Paint(form)
                 Dim colours As New HashSet(Of Integer)
                 For x As Integer = cell.Left To cell.Right - 1
