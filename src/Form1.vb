@@ -1103,6 +1103,10 @@ Public Class Form1
         SortSpread()
     End Sub
 
+    Private Sub Option1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option1.Click, Option2.Click
+        SortSpread()
+    End Sub
+
     Private Sub SortSpread()
         ' TextChanged also fires when the designer sets the default key texts, while the panel is
         ' still hidden. The guard keeps those calls from sorting. CLng throws on an empty or

@@ -273,6 +273,12 @@ Namespace AxFPSpreadADO
                 g.DrawLine(SystemPens.ControlDark, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
                 g.DrawLine(SystemPens.ControlDark, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
                 TextRenderer.DrawText(g, HeaderText(s, row, col), Font, rect, SystemColors.ControlText, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine)
+                ' The sort indicator: 1 points up, 2 down.
+                Dim indicator As Integer = If(s.SortIndicators.ContainsKey(col), s.SortIndicators(col), If(s.SortIndicators.ContainsKey(-1), s.SortIndicators(-1), 0))
+                If s.UserColAction = UserColActionConstants.UserColActionSort AndAlso indicator <> 0 AndAlso col >= 1 AndAlso Norm(row) = -1000 + s.ColHeaderRows - 1 Then
+                    Dim x As Integer = rect.Right - 10, y As Integer = rect.Top + rect.Height \ 2, tip As Integer = If(indicator = 1, -3, 3)
+                    g.FillPolygon(SystemBrushes.ControlDark, {New Point(x - 4, y - tip), New Point(x + 4, y - tip), New Point(x, y + tip)})
+                End If
                 Return
             End If
             g.DrawLine(Pens.LightGray, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)

@@ -55,6 +55,7 @@ Namespace AxFPSpreadADO
             Next
             Dim s As SheetData = sheets(shown), row, col As Integer
             If Not HitCell(e.Location, row, col) OrElse Not EndEdit(True) Then Return
+            If row < 1 AndAlso col >= 1 Then HeaderClick(s, col)
             If row < 1 OrElse col = 0 Then Return
             Dim block As Rectangle = BlockAt(s, row, col)
             row = block.Y

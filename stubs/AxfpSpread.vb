@@ -614,8 +614,74 @@ Namespace AxFPSpreadADO
 
         Public WriteOnly Property Action As ActionConstants
             Set(value As ActionConstants)
+                If value = ActionConstants.ActionSort Then Sort(Cur, Col, Col2, Row, Row2, Cur.SortBy = SortByConstants.SortByCol, Cur.SortKeys, Cur.SortKeyOrders)
+                Changed(Cur)
             End Set
         End Property
+
+        ''' <summary>
+        ''' Reorders whole rows of the block (or whole columns, byCol) by the key columns (or rows),
+        ''' each with its order, 2 descending. -1 means every row or column. Numbers compare as
+        ''' numbers, before text; lines that tie on every key keep their order.
+        ''' </summary>
+        Private Shared Sub Sort(s As SheetData, col1 As Integer, col2 As Integer, row1 As Integer, row2 As Integer, byCol As Boolean, keys() As Integer, orders() As Integer)
+            If col1 = -1 OrElse col2 = -1 Then
+                col1 = 1
+                col2 = s.MaxCols
+            End If
+            If row1 = -1 OrElse row2 = -1 Then
+                row1 = 1
+                row2 = s.MaxRows
+            End If
+            Dim first As Integer = If(byCol, col1, row1), last As Integer = If(byCol, col2, row2)
+            Dim across As IEnumerable(Of Integer) = If(byCol, Enumerable.Range(row1, row2 - row1 + 1), Enumerable.Range(col1, col2 - col1 + 1))
+            Dim at As Func(Of Integer, Integer, (Integer, Integer)) = Function(line, other) If(byCol, (other, line), (line, other))
+            Dim order As Comparison(Of Integer) =
+                Function(a, b)
+                    For k As Integer = 1 To keys.Length - 1
+                        If keys(k) < 1 Then Continue For
+                        Dim result As Integer = CompareText(CellText(s, at(a, keys(k)).Item1, at(a, keys(k)).Item2), CellText(s, at(b, keys(k)).Item1, at(b, keys(k)).Item2))
+                        If result <> 0 Then Return If(orders(k) = 2, -result, result)
+                    Next
+                    Return 0
+                End Function
+            Dim sorted As List(Of Integer) = Enumerable.Range(first, last - first + 1).OrderBy(Function(line) line, Comparer(Of Integer).Create(order)).ToList()
+            Dim moved As New Dictionary(Of (Integer, Integer), Dictionary(Of String, Object))
+            For Each line As Integer In sorted
+                For Each other As Integer In across
+                    If s.Cells.ContainsKey(at(line, other)) Then moved(at(line, other)) = s.Cells(at(line, other))
+                    s.Cells.Remove(at(line, other))
+                Next
+            Next
+            For i As Integer = 0 To sorted.Count - 1
+                For Each other As Integer In across
+                    If moved.ContainsKey(at(sorted(i), other)) Then s.Cells(at(first + i, other)) = moved(at(sorted(i), other))
+                Next
+            Next
+        End Sub
+
+        Private Shared Function CompareText(a As String, b As String) As Integer
+            Dim x, y As Double
+            Dim aNumber As Boolean = Double.TryParse(a, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, x)
+            Dim bNumber As Boolean = Double.TryParse(b, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, y)
+            If aNumber AndAlso bNumber Then Return x.CompareTo(y)
+            If aNumber <> bNumber Then Return If(aNumber, -1, 1)
+            Return String.Compare(a, b, StringComparison.OrdinalIgnoreCase)
+        End Function
+
+        ''' <summary>
+        ''' With UserColActionSort, a column header click sorts the rows by that column, the other
+        ''' way on a second click, and shows that order's indicator.
+        ''' </summary>
+        Private Sub HeaderClick(s As SheetData, col As Integer)
+            If s.UserColAction <> UserColActionConstants.UserColActionSort Then Return
+            Dim order As Integer = If(s.SortedCol = col AndAlso s.SortedOrder = 1, 2, 1)
+            Sort(s, 1, s.MaxCols, 1, s.MaxRows, False, {0, col}, {0, order})
+            s.SortedCol = col
+            s.SortedOrder = order
+            s.SortIndicators(col) = order
+            Invalidate()
+        End Sub
 
         Public Sub AddCellSpan(col As Integer, row As Integer, numCols As Integer, numRows As Integer)
             Cur.Spans.Add(New Rectangle(col, Norm(row), numCols, numRows))
@@ -795,6 +861,8 @@ Namespace AxFPSpreadADO
         Public ReadOnly SortKeys(3) As Integer
         Public ReadOnly SortKeyOrders(3) As Integer
         Public ReadOnly SortIndicators As New Dictionary(Of Integer, Integer)
+        ' The column and order of the last header-click sort.
+        Public SortedCol, SortedOrder As Integer
         Public SortBy, UserColAction, OperationMode, VScrollSpecialType, VisibleCols, VisibleRows As Integer
         Public ScrollBars As Integer = 3
         Public AllowUserFormulas, AutoSize, VScrollSpecial, VirtualMode As Boolean
