@@ -9,6 +9,7 @@ Namespace AxFPSpreadADO
         Private ReadOnly vBar As New VScrollBar
         Friend shown As Integer = 1
         Private twipsX, twipsY, charW As Single
+        Private loading As Boolean
 
         Private Sub InitDisplay()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
@@ -189,9 +190,70 @@ Namespace AxFPSpreadADO
                 vBar.Maximum = top + page - 1
                 vBar.Value = s.TopRow
                 vBar.Visible = True
+                vBar.Invalidate()
             Else
                 vBar.Visible = False
             End If
+            LoadRows(s)
+        End Sub
+
+        ''' <summary>
+        ''' On a virtual sheet on screen, asks through QueryData for the rows in view that the
+        ''' buffer lacks, at most VirtualRows at a time. Moving past the buffer drops the rows no
+        ''' longer needed but VirtualOverlap rows next to the new ones.
+        ''' </summary>
+        Private Sub LoadRows(s As SheetData)
+            If Not s.VirtualMode OrElse s IsNot sheets(shown) OrElse loading Then Return
+            Dim first As Integer = s.TopRow, last As Integer = Math.Min(LastVisibleRow(s), RowCount(s))
+            Dim bottom As Integer = s.VirtualTop + s.VirtualCount - 1, chunk As Integer = Math.Max(1, s.VirtualRows)
+            If s.VirtualCount > 0 AndAlso first >= s.VirtualTop AndAlso last <= bottom Then Return
+            loading = True
+            Try
+                If s.VirtualCount > 0 AndAlso first >= s.VirtualTop AndAlso first <= bottom + 1 Then
+                    Keep(s, Math.Max(s.VirtualTop, Math.Min(first, bottom + 1 - s.VirtualOverlap)), bottom)
+                ElseIf s.VirtualCount > 0 AndAlso last >= s.VirtualTop - 1 AndAlso last <= bottom Then
+                    Keep(s, s.VirtualTop, Math.Min(bottom, Math.Max(last, s.VirtualTop - 1 + s.VirtualOverlap)))
+                Else
+                    Keep(s, first, first - 1)
+                End If
+                Do While s.VirtualTop > first
+                    Dim start As Integer = Math.Max(1, s.VirtualTop - chunk)
+                    If Query(s, start, s.VirtualTop - start, True) = 0 Then Exit Do
+                Loop
+                Do While s.VirtualTop + s.VirtualCount - 1 < last
+                    If Query(s, s.VirtualTop + s.VirtualCount, chunk, False) = 0 Then Exit Do
+                Loop
+            Finally
+                loading = False
+            End Try
+        End Sub
+
+        ' Asks for rows before (prepend) or after the buffer, which holds them while Form1 reads it.
+        Private Function Query(s As SheetData, start As Integer, count As Integer, prepend As Boolean) As Integer
+            count = Math.Min(count, RowCount(s) - start + 1)
+            If count <= 0 Then Return 0
+            If prepend Then s.VirtualTop = start
+            s.VirtualCount += count
+            Dim request As New _DSpreadEvents_QueryDataEvent With {.row = start, .rowsNeeded = count}
+            RaiseEvent QueryData(Me, request)
+            If Not prepend Then s.VirtualCount -= count - Math.Min(count, request.rowsLoaded)
+            Return request.rowsLoaded
+        End Function
+
+        ' Drops the buffered rows outside first..last, telling Form1 through VirtualClearData.
+        Private Sub Keep(s As SheetData, first As Integer, last As Integer)
+            Dim dropped As Boolean = False
+            For r As Integer = s.VirtualTop To s.VirtualTop + s.VirtualCount - 1
+                If r < first OrElse r > last Then
+                    dropped = True
+                    For Each key As (Integer, Integer) In s.Cells.Keys.Where(Function(k) k.Item1 = r AndAlso k.Item2 >= 1).ToList()
+                        s.Cells.Remove(key)
+                    Next
+                End If
+            Next
+            s.VirtualTop = first
+            s.VirtualCount = Math.Max(0, last - first + 1)
+            If dropped Then RaiseEvent VirtualClearData(Me, New _DSpreadEvents_VirtualClearDataEvent)
         End Sub
 
         Private Sub ScrollTo(top As Integer)

@@ -615,6 +615,11 @@ Namespace AxFPSpreadADO
         Public WriteOnly Property Action As ActionConstants
             Set(value As ActionConstants)
                 If value = ActionConstants.ActionSort Then Sort(Cur, Col, Col2, Row, Row2, Cur.SortBy = SortByConstants.SortByCol, Cur.SortKeys, Cur.SortKeyOrders)
+                ' Reloads the buffer where the view is, at the current VirtualRows.
+                If value = ActionConstants.ActionVModeRefresh AndAlso Cur.VirtualMode Then
+                    Keep(Cur, Cur.TopRow, Cur.TopRow - 1)
+                    LoadRows(Cur)
+                End If
                 Changed(Cur)
             End Set
         End Property
