@@ -110,7 +110,8 @@ Namespace AxFPSpreadADO
             Dim s As SheetData = sheets(shown)
             editing = New Point(col, row)
             editor.MaxLength = GetP(s, row, col, "TypeEditLen", 60)
-            editor.Text = If(typed, CellText(s, row, col))
+            Dim formula As Object = Own(s, row, col).Get("Formula")
+            editor.Text = If(typed, If(formula Is Nothing, CellText(s, row, col), "=" & formula))
             Dim rect As Rectangle = BlockRect(s, BlockAt(s, row, col))
             rect.Inflate(-2, -2)
             editor.Bounds = rect
@@ -127,7 +128,16 @@ Namespace AxFPSpreadADO
             If editing = Point.Empty Then Return EndCustomEdit()
             Dim cell As Point = editing
             editing = Point.Empty
-            If keep Then Own(sheets(shown), cell.Y, cell.X)("Text") = editor.Text
+            If keep Then
+                ' With AllowUserFormulas, typing "=" starts a formula; other text replaces one.
+                Dim s As SheetData = sheets(shown), settings As Dictionary(Of String, Object) = Own(s, cell.Y, cell.X)
+                settings.Remove("Formula")
+                settings("Text") = editor.Text
+                If s.AllowUserFormulas AndAlso editor.Text.StartsWith("=") Then
+                    settings("Formula") = editor.Text.Substring(1)
+                    settings("Text") = ""
+                End If
+            End If
             editor.Visible = False
             Invalidate()
             Return True

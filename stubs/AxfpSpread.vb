@@ -117,12 +117,16 @@ Namespace AxFPSpreadADO
             End Set
         End Property
 
+        ''' <summary>
+        ''' The formula as written; "" removes it.
+        ''' </summary>
         Public Property Formula As String
             Get
                 Return If(Own(Cur, Row, Col).Get("Formula"), "")
             End Get
             Set(value As String)
-                Own(Cur, Row, Col)("Formula") = value
+                Own(Cur, Row, Col).Remove("Formula")
+                If value <> "" Then Own(Cur, Row, Col)("Formula") = value
                 Changed(Cur)
             End Set
         End Property
@@ -629,7 +633,7 @@ Namespace AxFPSpreadADO
         ''' each with its order, 2 descending. -1 means every row or column. Numbers compare as
         ''' numbers, before text; lines that tie on every key keep their order.
         ''' </summary>
-        Private Shared Sub Sort(s As SheetData, col1 As Integer, col2 As Integer, row1 As Integer, row2 As Integer, byCol As Boolean, keys() As Integer, orders() As Integer)
+        Private Sub Sort(s As SheetData, col1 As Integer, col2 As Integer, row1 As Integer, row2 As Integer, byCol As Boolean, keys() As Integer, orders() As Integer)
             If col1 = -1 OrElse col2 = -1 Then
                 col1 = 1
                 col2 = s.MaxCols
@@ -703,22 +707,6 @@ Namespace AxFPSpreadADO
             Return True
         End Function
 
-        Public Function CFGetParamInfo(param As Integer, ByRef type As ValueTypeConstants, ByRef status As ValueStatusConstants) As Boolean
-            status = ValueStatusConstants.ValueStatusEmpty
-            Return False
-        End Function
-
-        Public Function CFGetLongParam(param As Integer) As Integer
-            Return 0
-        End Function
-
-        Public Function CFGetDoubleParam(param As Integer) As Double
-            Return 0
-        End Function
-
-        Public Sub CFSetResult(value As Object)
-        End Sub
-
         ''' <summary>
         ''' Registers a custom cell type; its events are raised for the cells that name it.
         ''' </summary>
@@ -746,7 +734,7 @@ Namespace AxFPSpreadADO
             For Each key As (Integer, Integer) In s.Cells.Keys
                 If key.Item2 = col AndAlso key.Item1 <> -1 Then widest = Math.Max(widest, Measure(DisplayText(s, key.Item1, col), 0).Width)
             Next
-            Return widest / CharWidth
+            Return (widest + 4) / CharWidth
         End Function
 
         ''' <summary>
@@ -834,10 +822,14 @@ Namespace AxFPSpreadADO
             Changed(Cur)
         End Sub
 
-        Friend Shared Function CellText(s As SheetData, row As Integer, col As Integer) As String
+        ''' <summary>
+        ''' A cell's text, or its formula's value.
+        ''' </summary>
+        Friend Function CellText(s As SheetData, row As Integer, col As Integer) As String
             Dim found As Dictionary(Of String, Object) = Nothing
-            If s.Cells.TryGetValue((Norm(row), col), found) Then Return If(found.Get("Text"), "")
-            Return ""
+            If Not s.Cells.TryGetValue((Norm(row), col), found) Then Return ""
+            If found.ContainsKey("Formula") Then Return FormulaText(s, found("Formula"))
+            Return If(found.Get("Text"), "")
         End Function
 
     End Class
