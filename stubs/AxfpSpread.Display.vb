@@ -44,13 +44,13 @@ Namespace AxFPSpreadADO
             End Using
         End Function
 
-        Friend Function ColPx(s As SheetData, col As Integer) As Integer
+        Private Function ColPx(s As SheetData, col As Integer) As Integer
             Dim width As Double
             If Not s.ColWidths.TryGetValue(col, width) Then width = If(col = 0, 6, 9)
             Return CInt(width * CharWidth)
         End Function
 
-        Friend Function RowPx(s As SheetData, row As Integer) As Integer
+        Private Function RowPx(s As SheetData, row As Integer) As Integer
             Dim height As Double
             If Not s.RowHeights.TryGetValue(Norm(row), height) Then height = 12.75
             Return CInt(height * 20 / twipsY)

@@ -210,7 +210,7 @@ Namespace AxFPSpreadADO
                 Dim name As String = GetP(s, row, col, "TypeCustomName", "")
                 If customTypes.ContainsKey(name) AndAlso customTypes(name)(2) Then
                     Dim rect As Rectangle = BlockRect(s, BlockAt(s, row, col))
-                    Dim where As New _DSpreadEvents_CTIsReservedLocationEvent With {.name = name, .cellLeft = rect.Left, .cellTop = rect.Top,
+                    Dim where As New _DSpreadEvents_CTIsReservedLocationEvent With {.name = name, .cellTop = rect.Top,
                         .cellRight = rect.Right, .cellBottom = rect.Bottom, .x = e.X, .y = e.Y}
                     RaiseEvent CTIsReservedLocation(Me, where)
                     If where.reservedCursorId <> 0 Then

@@ -539,12 +539,13 @@ Namespace AxFPSpreadADO
             End Set
         End Property
 
+        ' Keys 1 to 3.
         Public Sub set_SortKey(index As Integer, value As Integer)
-            Cur.SortKeys(index) = value
+            If index >= 1 AndAlso index <= 3 Then Cur.SortKeys(index) = value
         End Sub
 
         Public Sub set_SortKeyOrder(index As Integer, value As SortKeyOrderConstants)
-            Cur.SortKeyOrders(index) = value
+            If index >= 1 AndAlso index <= 3 Then Cur.SortKeyOrders(index) = value
         End Sub
 
         Public Property UserColAction As UserColActionConstants

@@ -51,7 +51,6 @@ Namespace AxFPSpreadADO
 
     Public Class _DSpreadEvents_CTIsReservedLocationEvent
         Public name As String
-        Public cellLeft As Integer
         Public cellTop As Integer
         Public cellRight As Integer
         Public cellBottom As Integer
