@@ -774,6 +774,7 @@ Namespace AxFPSpreadADO
         Private _cursorStyle As CursorStyleConstants
         Private ReadOnly customNames As New Dictionary(Of String, String)
         Private ReadOnly customFunctions As New Dictionary(Of String, Integer)
+        ' Each custom cell type's flags: editable, editor control, reserved locations, renderer control.
         Private ReadOnly customTypes As New Dictionary(Of String, Boolean())
 
         ' Row 0 is the top header row.
