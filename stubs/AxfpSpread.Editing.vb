@@ -205,7 +205,7 @@ Namespace AxFPSpreadADO
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             Dim s As SheetData = sheets(shown), row, col As Integer
-            Dim chosen As Cursor = If(_cursorStyle = CursorStyleConstants.CursorStyleArrow, Cursors.Arrow, Cursors.Default)
+            Dim chosen As Cursor = StyleCursor()
             If HitCell(e.Location, row, col) AndAlso row >= 1 AndAlso col >= 1 AndAlso GetP(s, row, col, "CellType", 0) = CellTypeConstants.CellTypeCustom Then
                 Dim name As String = GetP(s, row, col, "TypeCustomName", "")
                 If customTypes.ContainsKey(name) AndAlso customTypes(name)(2) Then

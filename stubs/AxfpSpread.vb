@@ -767,9 +767,13 @@ Namespace AxFPSpreadADO
             End Get
             Set(value As CursorStyleConstants)
                 _cursorStyle = value
-                Cursor = If(value = CursorStyleConstants.CursorStyleArrow, Cursors.Arrow, Cursors.Default)
+                Cursor = StyleCursor()
             End Set
         End Property
+
+        Private Function StyleCursor() As Cursor
+            Return If(_cursorStyle = CursorStyleConstants.CursorStyleArrow, Cursors.Arrow, Cursors.Default)
+        End Function
 
         Private _cursorStyle As CursorStyleConstants
         Private ReadOnly customNames As New Dictionary(Of String, String)
