@@ -14,7 +14,12 @@ Namespace AxFPSpreadADO
         Private ReadOnly renderers As New HashSet(Of String)
 
         Private Sub InitEditing()
-            AddHandler editor.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Escape Then EndEdit(e.KeyCode = Keys.Enter)
+            ' Enter or Escape hands the keyboard back to the grid, so typing opens the active cell again.
+            AddHandler editor.KeyDown, Sub(sender, e)
+                                           If e.KeyCode <> Keys.Enter AndAlso e.KeyCode <> Keys.Escape Then Return
+                                           EndEdit(e.KeyCode = Keys.Enter)
+                                           Focus()
+                                       End Sub
             AddHandler editor.LostFocus, Sub() EndEdit(True)
             AddHandler list.DropDownClosed, AddressOf CloseList
             Controls.Add(editor)
@@ -117,7 +122,8 @@ Namespace AxFPSpreadADO
             editor.Bounds = rect
             editor.Visible = True
             editor.Focus()
-            editor.SelectionStart = editor.TextLength
+            ' A click selects the text, so typing replaces it; typing on the grid goes on after its key.
+            If typed Is Nothing Then editor.SelectAll() Else editor.SelectionStart = editor.TextLength
         End Sub
 
         ''' <summary>

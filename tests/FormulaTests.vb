@@ -1,8 +1,9 @@
 Public Class FormulaTests
 
+    ' Typing replaces what the editor has selected: after a click, the cell's whole text.
     Private Shared Sub Type(form As OverView.Form1, row As Integer, col As Integer, text As String)
         ClickCell(form, row, col)
-        form.spread.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).Text = text
+        form.spread.Controls.OfType(Of TextBox)().Single(Function(box) box.Visible).SelectedText = text
         ClickCell(form, 12, 1)
     End Sub
 
