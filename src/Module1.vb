@@ -15,7 +15,7 @@ Module Module1
 
     Public Const IDC_ARROW As Integer = 32512
     Public Const IDC_CROSS As Integer = 32515
-    Declare Function LoadCursor Lib "user32.dll" Alias "LoadCursorA" (ByVal hInstance As Long, ByVal lpCursorName As Long) As Long
+    Declare Function LoadCursor Lib "user32.dll" Alias "LoadCursorA" (ByVal hInstance As IntPtr, ByVal lpCursorName As IntPtr) As IntPtr
     Declare Function GetSystemMetrics Lib "user32" (ByVal index As Integer) As Integer
 
     ''' <summary>
@@ -25,7 +25,11 @@ Module Module1
            (ByVal hWnd As Integer, ByVal Msg As Integer, _
             ByVal wParam As Integer, ByRef lParam As Integer) As Integer
 
-    Declare Function DrawFrameControl Lib "user32" (ByVal hdc As Long, ByVal lprc As Rectangle, ByVal uType As Long, ByVal uState As Long) As Boolean
+    Structure RECT
+        Public Left, Top, Right, Bottom As Integer
+    End Structure
+
+    Declare Function DrawFrameControl Lib "user32" (ByVal hdc As IntPtr, ByRef lprc As RECT, ByVal uType As Integer, ByVal uState As Integer) As Boolean
 
     ''' <summary>
     ''' Upper bound is inclusive: 301 entries, indexes 0 to 300, each Nothing until set.

@@ -10,7 +10,7 @@ int32_t GetSystemMetrics(int32_t index)
 }
 
 /* A standard cursor's id stands for its handle; the grid stand-in shows the cursor it names. */
-int64_t LoadCursorA(int64_t instance, int64_t name)
+intptr_t LoadCursorA(intptr_t instance, intptr_t name)
 {
     return name;
 }
