@@ -822,12 +822,14 @@ Public Class Form1
         ' starts at 184 and is 16 wide.
         Dim clipb As New Rectangle(rc.Right - GetSystemMetrics(2) + 1, rc.Top, GetSystemMetrics(2) - 1, rc.Height)
 
-        Graphics.FromHdc(hdc).DrawString(Value, DateTimePicker1.Font, Brushes.Black, clip.Left, clip.Top)
+        Dim g As Graphics = Graphics.FromHdc(hdc)
+        g.DrawString(Value, DateTimePicker1.Font, Brushes.Black, clip.Left, clip.Top)
 
         Dim comboBoxDroppedDownNormal As VisualStyleElement = VisualStyleElement.ComboBox.DropDownButton.Normal
         ' VisualStyleRenderer throws when visual styles are not enabled for the application.
         Dim renderer As VisualStyleRenderer = New VisualStyleRenderer(comboBoxDroppedDownNormal)
-        renderer.DrawBackground(Graphics.FromHdc(hdc), clipb)
+        renderer.DrawBackground(g, clipb)
+        g.Dispose()
         Return True
     End Function
 
@@ -858,7 +860,7 @@ Public Class Form1
 
         Dim type1 As ValueTypeConstants
         Dim type2 As ValueTypeConstants
-        Dim val1 As Integer = 0
+        Dim val1 As Object = 0
         Dim val2 As Object = 0
 
         Dim ret1 As Boolean = spread.CFGetParamInfo(1, type1, status1)
@@ -913,10 +915,11 @@ Public Class Form1
 
         ' Shrinks the box by 1 pixel on each side; the shape is drawn inside it.
         rect.Inflate(-1, -1)
+        Dim g As Graphics = Graphics.FromHdc(e.hDC)
         If e.style = 1 Then
-            Graphics.FromHdc(e.hDC).DrawEllipse(Pens.Red, rect)
+            g.DrawEllipse(Pens.Red, rect)
         ElseIf e.style = 2 Then
-            Graphics.FromHdc(e.hDC).DrawRectangle(Pens.Red, rect)
+            g.DrawRectangle(Pens.Red, rect)
         ElseIf e.style = 3 Then
 
             ' Twelve points cut each corner 5 pixels in, with a point 2 pixels in at the bend,
@@ -949,9 +952,9 @@ Public Class Form1
             points(11).X = rect.X + 2
             points(11).Y = rect.Y + 2
 
-            Graphics.FromHdc(e.hDC).DrawPolygon(Pens.Red, points)
+            g.DrawPolygon(Pens.Red, points)
         ElseIf e.style = 4 Then
-            Graphics.FromHdc(e.hDC).FillRectangle(Brushes.Red, rect)
+            g.FillRectangle(Brushes.Red, rect)
         End If
 
         ' The text is read through the current Col and Row, so painting leaves them pointing at
@@ -961,7 +964,9 @@ Public Class Form1
         Dim format As New System.Drawing.StringFormat
         format.Alignment = StringAlignment.Center
         format.LineAlignment = StringAlignment.Center
-        Graphics.FromHdc(e.hDC).DrawString(spread.Text, spread.Font, Brushes.Blue, rect, format)
+        g.DrawString(spread.Text, spread.Font, Brushes.Blue, rect, format)
+        format.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub spread_QueryData(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_QueryDataEvent) Handles spread.QueryData
@@ -1041,19 +1046,19 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The refresh reloads the virtual buffer at the new size, and CLng throws on an empty or
-    ''' non-numeric box. The designer setting the default text also fires this while the panel is
-    ''' hidden, and the guard ignores that call.
+    ''' The refresh reloads the virtual buffer at the new size. An empty or non-numeric box, as
+    ''' while the user retypes it, is skipped. The designer setting the default text also fires
+    ''' this while the panel is hidden, and the guard ignores that call.
     ''' </summary>
     Private Sub VOverlap_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VOverlap.TextChanged
-        If virtualPanel.Visible = True Then
+        If virtualPanel.Visible = True AndAlso IsNumeric(VOverlap.Text) Then
             spread.VirtualOverlap = CLng(VOverlap.Text)
             spread.Action = ActionConstants.ActionVModeRefresh
         End If
     End Sub
 
     Private Sub VRows_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VRows.TextChanged
-        If virtualPanel.Visible = True Then
+        If virtualPanel.Visible = True AndAlso IsNumeric(VRows.Text) Then
             spread.VirtualRows = CLng(VRows.Text)
             spread.Action = ActionConstants.ActionVModeRefresh
         End If
@@ -1109,9 +1114,9 @@ Public Class Form1
 
     Private Sub SortSpread()
         ' TextChanged also fires when the designer sets the default key texts, while the panel is
-        ' still hidden. The guard keeps those calls from sorting. CLng throws on an empty or
-        ' non-numeric box.
-        If sortPanel.Visible = True Then
+        ' still hidden. The guard keeps those calls from sorting, and it waits while a key box is
+        ' empty or non-numeric.
+        If sortPanel.Visible = True AndAlso IsNumeric(SortKey1.Text) AndAlso IsNumeric(SortKey2.Text) AndAlso IsNumeric(SortKey3.Text) Then
             ' The designer checks neither Option1 nor Option2, so until Rows is chosen this sorts
             ' by column. In the same way, any key whose Ascending button is unchecked sorts
             ' descending.
@@ -1153,7 +1158,7 @@ Public Class Form1
     End Sub
 
     Sub SetColWidths()
-        For i As Integer = 1 To spread.MaxCols - 1
+        For i As Integer = 1 To spread.MaxCols
             spread.set_ColWidth(i, spread.get_MaxTextColWidth(i) + 4)
         Next i
     End Sub
@@ -1183,7 +1188,7 @@ Public Class Form1
         Else
             add = False
         End If
-        For i As Integer = 1 To spread.MaxRows - 1
+        For i As Integer = 1 To spread.MaxRows
             spread.Row = i
 
             If add Then
@@ -1202,7 +1207,7 @@ Public Class Form1
         Else
             add = False
         End If
-        For i As Integer = 1 To spread.MaxCols - 1
+        For i As Integer = 1 To spread.MaxCols
             spread.Col = i
 
             If add Then

@@ -36,4 +36,13 @@ Public Class FormulaTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub MaximumKeepsFractionalArguments()
+        Using form As OverView.Form1 = Open()
+            ShowSheet(form, 5)
+            Type(form, 5, 2, "=MAXIMUM(D2,B1)")
+            Assert.Equal("31.5", TextAt(form, 5, 5, 2))
+        End Using
+    End Sub
+
 End Class

@@ -19,6 +19,7 @@ Public Class SortTests
         Using form As OverView.Form1 = Open()
             ShowSheet(form, 3)
             form.Option1.PerformClick()
+            form.SortKey1.Text = ""
             form.SortKey1.Text = "3"
             form.SKO1D.PerformClick()
             Assert.Equal({"4657", "907", "664", "512", "321", "111", "99", "97", "43", "43", "8", "6", "4", "3"}, Column(form, 3))

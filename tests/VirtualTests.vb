@@ -28,6 +28,9 @@ Public Class VirtualTests
     Public Sub NewRowCountReloadsTheBuffer()
         Using form As OverView.Form1 = Open()
             ShowSheet(form, 4)
+            ' Clearing a box to retype it waits for the number.
+            form.VRows.Text = ""
+            form.VOverlap.Text = ""
             form.VRows.Text = "50"
             Assert.Equal("50", form.VCurRowCnt.Text)
             Assert.Equal("Vernon", TextAt(form, 4, 49, 2))
