@@ -479,10 +479,10 @@ Public Class Form1
         spread.TypeCheckText = "Check me"
 
         spread.Row = 6
-        ' Style 1 selects the ellipse branch in spread_DrawItem, which also draws the cell's text
-        ' centred.
+        ' STYLE_ELLIPSE selects the ellipse branch in spread_DrawItem, which also draws the cell's
+        ' text centred.
         spread.CellType = CellTypeConstants.CellTypeOwnerDrawn
-        spread.TypeOwnerDrawStyle = 1
+        spread.TypeOwnerDrawStyle = STYLE_ELLIPSE
 
 
         spread.set_RowHeight(12, 15)
@@ -739,12 +739,11 @@ Public Class Form1
     ''' anywhere else in the cell.
     ''' </summary>
     Private Sub spread_CTGetReservedCursor(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_CTGetReservedCursorEvent) Handles spread.CTGetReservedCursor
-        ' hard coded cursor ids
         If (e.reservedCursorId = 1) Then
-            e.reservedCursor = LoadCursor(0, 32512)
+            e.reservedCursor = LoadCursor(0, IDC_ARROW)
             spread.CursorStyle = FPSpreadADO.CursorStyleConstants.CursorStyleArrow
         Else
-            e.reservedCursor = LoadCursor(0, 32515)
+            e.reservedCursor = LoadCursor(0, IDC_CROSS)
             spread.CursorStyle = FPSpreadADO.CursorStyleConstants.CursorStyleDefault
         End If
     End Sub
@@ -836,8 +835,8 @@ Public Class Form1
     Private Sub spread_CTStopEditing(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_CTStopEditingEvent) Handles spread.CTStopEditing
         If e.name = "DTPicker" Then
             Dim result As Integer
-            ' A nonzero reply to message 4104 cancels the stop, so the cell stays in edit mode.
-            Dim lResult As Long = SendMessage(DateTimePicker1.Handle, 4104, 0, result)
+            ' A nonzero reply to DTM_MONTHCAL cancels the stop, so the cell stays in edit mode.
+            Dim lResult As Long = SendMessage(DateTimePicker1.Handle, DTM_MONTHCAL, 0, result)
             If lResult > 0 Then
                 e.cancel = True
             End If
@@ -916,11 +915,11 @@ Public Class Form1
         ' Shrinks the box by 1 pixel on each side; the shape is drawn inside it.
         rect.Inflate(-1, -1)
         Dim g As Graphics = Graphics.FromHdc(e.hDC)
-        If e.style = 1 Then
+        If e.style = STYLE_ELLIPSE Then
             g.DrawEllipse(Pens.Red, rect)
-        ElseIf e.style = 2 Then
+        ElseIf e.style = STYLE_RECTANGLE Then
             g.DrawRectangle(Pens.Red, rect)
-        ElseIf e.style = 3 Then
+        ElseIf e.style = STYLE_ROUNDRECT Then
 
             ' Twelve points cut each corner 5 pixels in, with a point 2 pixels in at the bend,
             ' which gives rounded corners. The cell must be at least 10 pixels each way for the
@@ -953,7 +952,7 @@ Public Class Form1
             points(11).Y = rect.Y + 2
 
             g.DrawPolygon(Pens.Red, points)
-        ElseIf e.style = 4 Then
+        ElseIf e.style = STYLE_FILLRECT Then
             g.FillRectangle(Brushes.Red, rect)
         End If
 
