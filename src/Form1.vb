@@ -228,8 +228,9 @@ Public Class Form1
         names(212) = "Stanley"
         names(213) = "Marvin"
 
-        ' QueryData reads a(row) directly, so this must run before virtual mode requests any rows.
-        a = names
+        ' QueryData reads rowNames(row) directly, so this must run before virtual mode requests any
+        ' rows.
+        rowNames = names
 
     End Sub
 
@@ -286,8 +287,8 @@ Public Class Form1
         spread.Row = 1
 
         ' With MaxCols 5 the last column used is 4, letter D, which gives SUM(B2:D5).
-        Dim maxcellai As String = spread.ColNumberToLetter(spread.MaxCols - 1) & 5
-        spread.Formula = "SUM(B2:" & maxcellai & ")"
+        Dim lastCell As String = spread.ColNumberToLetter(spread.MaxCols - 1) & 5
+        spread.Formula = "SUM(B2:" & lastCell & ")"
 
         spread.Row = 2
         ' With the values above this is 5*6 + 1.5 = 31.5.
@@ -350,7 +351,7 @@ Public Class Form1
         spread.Sheet = 4
         spread.MaxCols = 2
         spread.VirtualMode = True
-        ' This must not exceed the last index of a (213), because QueryData indexes a by row
+        ' This must not exceed the last index of rowNames (213), because QueryData indexes it by row
         ' number. VirtualRows 20 and VirtualOverlap 5 are the same values the VRows and VOverlap
         ' boxes start with, so the panel matches the grid at start.
         spread.VirtualMaxRows = 213
@@ -677,8 +678,8 @@ Public Class Form1
         spread.AddCellSpan(4, 1, 3, 7)
     End Sub
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' The order matters. InitArray fills a before InitVirtual turns on virtual mode. InitSpans
-        ' sets no Sheet, so it must run while the starting sheet is still active, before the other
+        ' The order matters. InitArray fills rowNames before InitVirtual turns on virtual mode.
+        ' InitSpans sets no Sheet, so it must run while the starting sheet is still active, before the other
         ' Init calls switch sheets.
         InitArray()
         InitSpans()
@@ -970,14 +971,15 @@ Public Class Form1
 
     Private Sub spread_QueryData(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_QueryDataEvent) Handles spread.QueryData
         ' Fills rows e.row through e.row + rowsNeeded - 1. For example, starting at row 21 with 20
-        ' needed fills rows 21 to 40, each with its row number in column 1 and a(row) in column 2.
+        ' needed fills rows 21 to 40, each with its row number in column 1 and rowNames(row) in
+        ' column 2.
         ' rowsLoaded must count every row filled.
         For row As Integer = e.row To e.row + e.rowsNeeded - 1
             spread.Row = row
             spread.Col = 1
             spread.Text = row
             spread.Col = 2
-            spread.Text = a(row)
+            spread.Text = rowNames(row)
             e.rowsLoaded = e.rowsLoaded + 1
         Next
         VCurTop.Text = CType(spread.VirtualCurTop, String)

@@ -34,5 +34,5 @@ Module Module1
     ''' <summary>
     ''' Upper bound is inclusive: 301 entries, indexes 0 to 300, each Nothing until set.
     ''' </summary>
-    Public a(300) As String
+    Public rowNames(300) As String
 End Module
