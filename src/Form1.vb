@@ -242,7 +242,7 @@ Public Class Form1
         spread.Sheet = 5
 
         ' HALFB1 stands for 0.5*B1. With B1 set to 3 by the Clip below, it evaluates to 1.5.
-        Dim ret As Integer = spread.SetCustomName("HALFB1", "0.5*B1")
+        spread.SetCustomName("HALFB1", "0.5*B1")
 
         ' Lets the user type a formula into the grid, as the note in column 5 invites.
         spread.AllowUserFormulas = True
@@ -296,11 +296,11 @@ Public Class Form1
 
         ' The 2 is the parameter count; CustomFunction reads only parameters 1 and 2. This formula
         ' evaluates to 7 (B3 7, C3 8), and the MAXIMUM below to 10.
-        ret = spread.AddCustomFunction("MINIMUM", 2)
+        spread.AddCustomFunction("MINIMUM", 2)
         spread.Row = 3
         spread.Formula = "MINIMUM(B3,C3)"
 
-        ret = spread.AddCustomFunction("MAXIMUM", 2)
+        spread.AddCustomFunction("MAXIMUM", 2)
         spread.Row = 4
         spread.Formula = "MAXIMUM(B4,C4)"
 
@@ -758,11 +758,7 @@ Public Class Form1
             ' The strip starts GetSystemMetrics(2) pixels left of the cell's right edge, the same
             ' width Draw_DTPicker paints as the button. This keeps the cursor change lined up with
             ' the drawn button.
-            Dim rc1 As New Rectangle(e.cellRight - GetSystemMetrics(2), e.cellRight, e.cellTop, e.cellBottom)
-            Dim pt As Point
-            pt.X = e.x
-            pt.Y = e.y
-            If pt.X > rc1.Left Then
+            If e.x > e.cellRight - GetSystemMetrics(2) Then
                 e.reservedCursorId = 1
             Else
                 e.reservedCursorId = 2
@@ -773,15 +769,11 @@ Public Class Form1
     Private Sub spread_CTPaintCell(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_CTPaintCellEvent) Handles spread.CTPaintCell
 
         Dim rc As New Rectangle(e.cellLeft, e.cellTop, e.cellRight - e.cellLeft, e.cellBottom - e.cellTop)
-        Dim brush As _
-            New System.Drawing.SolidBrush( _
-            Color.FromArgb(e.appearance.ForeColor))
 
         If e.name = "DTPicker" Then
             ' For any other cell name, handled is left as the control passed it.
             e.handled = Draw_DTPicker(e.hDC, e.value, e.appearance, rc)
         End If
-        brush.Dispose()
     End Sub
 
     Private Sub spread_CTSetValue(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_CTSetValueEvent) Handles spread.CTSetValue
@@ -790,7 +782,7 @@ Public Class Form1
             ' Date; text that does not parse as a date throws. handled is set for every cell name,
             ' not just DTPicker.
             If Len(e.value) > 0 Then
-                DateTimePicker1.Value() = CType(e.value, Date)
+                DateTimePicker1.Value = CType(e.value, Date)
             End If
         End If
         e.handled = True
@@ -863,8 +855,8 @@ Public Class Form1
         Dim val1 As Object = 0
         Dim val2 As Object = 0
 
-        Dim ret1 As Boolean = spread.CFGetParamInfo(1, type1, status1)
-        Dim ret2 As Boolean = spread.CFGetParamInfo(2, type2, status2)
+        spread.CFGetParamInfo(1, type1, status1)
+        spread.CFGetParamInfo(2, type2, status2)
 
 
         If (status1 = ValueStatusConstants.ValueStatusOK And status2 = ValueStatusConstants.ValueStatusOK) Then
@@ -982,7 +974,7 @@ Public Class Form1
             spread.Text = rowNames(row)
             e.rowsLoaded = e.rowsLoaded + 1
         Next
-        VCurTop.Text = CType(spread.VirtualCurTop, String)
+        VCurTop.Text = spread.VirtualCurTop
         VCurRowCnt.Text = spread.VirtualCurRowCount
 
     End Sub
@@ -1041,8 +1033,8 @@ Public Class Form1
     ''' </summary>
     Private Sub spread_VirtualClearData(ByVal sender As Object, ByVal e As AxFPSpreadADO._DSpreadEvents_VirtualClearDataEvent) Handles spread.VirtualClearData
         If virtualPanel.Visible = True Then
-            VCurTop.Text = CType(spread.VirtualCurTop, String)
-            VCurRowCnt.Text = CType(spread.VirtualCurRowCount, String)
+            VCurTop.Text = spread.VirtualCurTop
+            VCurRowCnt.Text = spread.VirtualCurRowCount
         End If
     End Sub
 
