@@ -808,19 +808,18 @@ Public Class Form1
     ''' spread_CTPaintCell stores in e.handled.
     ''' </summary>
     Private Function Draw_DTPicker(ByVal hdc As Long, ByVal Value As Object, ByVal app As CTAppearance, ByVal rc As Rectangle) As Boolean
-        ' Create button
-        Dim clip As New Rectangle(rc.Left + 2, rc.Top + 2, rc.Width, rc.Height)
+        Dim textRect As New Rectangle(rc.Left + 2, rc.Top + 2, rc.Width, rc.Height)
         ' The strip ends exactly at rc.Right. With a strip width of 17 and rc.Right at 200, it
         ' starts at 184 and is 16 wide.
-        Dim clipb As New Rectangle(rc.Right - GetSystemMetrics(2) + 1, rc.Top, GetSystemMetrics(2) - 1, rc.Height)
+        Dim buttonRect As New Rectangle(rc.Right - GetSystemMetrics(2) + 1, rc.Top, GetSystemMetrics(2) - 1, rc.Height)
 
         Dim g As Graphics = Graphics.FromHdc(hdc)
-        g.DrawString(Value, DateTimePicker1.Font, Brushes.Black, clip.Left, clip.Top)
+        g.DrawString(Value, DateTimePicker1.Font, Brushes.Black, textRect.Left, textRect.Top)
 
-        Dim comboBoxDroppedDownNormal As VisualStyleElement = VisualStyleElement.ComboBox.DropDownButton.Normal
+        Dim dropDownButtonNormal As VisualStyleElement = VisualStyleElement.ComboBox.DropDownButton.Normal
         ' VisualStyleRenderer throws when visual styles are not enabled for the application.
-        Dim renderer As VisualStyleRenderer = New VisualStyleRenderer(comboBoxDroppedDownNormal)
-        renderer.DrawBackground(g, clipb)
+        Dim renderer As VisualStyleRenderer = New VisualStyleRenderer(dropDownButtonNormal)
+        renderer.DrawBackground(g, buttonRect)
         g.Dispose()
         Return True
     End Function
